@@ -57,10 +57,10 @@ Public Class clsPlayers
 
         ' The rank tables start empty on every import, but moName is not cleared, so players from
         ' an earlier import or load remain.
-        moRank(RankEnv.All) = New Hashtable
-        moRank(RankEnv.Island) = New Hashtable
-        moRank(RankEnv.Coast) = New Hashtable
-        moRank(RankEnv.Bay) = New Hashtable
+        moRank(RankEnv.iGen) = New Hashtable
+        moRank(RankEnv.iIsland) = New Hashtable
+        moRank(RankEnv.iCoast) = New Hashtable
+        moRank(RankEnv.iBay) = New Hashtable
 
 
         ' On boucle les classements
