@@ -300,7 +300,7 @@ Public Class Ressource
                 Return Nothing
             End If
             Dim imgTmp As Image
-            For Each sFile As String In IO.Directory.GetFiles(IO.Path.Combine(goPar.Param("AppPath"), "Data\Images"), Me.sID + ".*")
+            For Each sFile As String In IO.Directory.GetFiles(IO.Path.Combine(goPar.Param("AppPath"), "Data/Images"), Me.sID + ".*")
                 Try
                     imgTmp = Image.FromFile(sFile)
                 Catch ex As Exception
@@ -311,7 +311,7 @@ Public Class Ressource
             If bDL Then
                 Dim frmDL As New frmDownload
                 If frmDL.PDownload(msURLImage, IO.Path.Combine(goPar.Param("AppPath"), "Data\Images\" & sID), DLType.Image) Then
-                    For Each sFile As String In IO.Directory.GetFiles(IO.Path.Combine(goPar.Param("AppPath"), "Data\Images"), Me.sID + ".*")
+                    For Each sFile As String In IO.Directory.GetFiles(IO.Path.Combine(goPar.Param("AppPath"), "Data/Images"), Me.sID + ".*")
                         Try
                             imgTmp = Image.FromFile(sFile)
                         Catch ex As Exception

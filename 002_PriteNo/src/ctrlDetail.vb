@@ -70,7 +70,7 @@ Public Class ctrlDetail
         Else
             cmdAction.Text = moTrad.Trad("CMD_START")
         End If
-        cmdAction.Enabled = moRess.isInstallable Or moRess.isUpdatable Or moRess.isStartable
+        cmdAction.Enabled = moRess.isInstallable Or (moRess.iStatus = Ressource.cStatus.ciNeedUpdate And moRess.isUpdatable) Or moRess.isStartable
         cmdUninstall.Enabled = moRess.isUnInstallable
         cmdWeb.Enabled = moRess.sDescURL <> ""
         cmdLog.Visible = moRess.bPack

@@ -231,6 +231,7 @@ Partial Class frmPilot
         'frmPilot
         '
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
+        Me.AutoScale = False
         Me.ClientSize = New System.Drawing.Size(782, 516)
         Me.Controls.Add(Me.tlbOutils)
         Me.Controls.Add(Me.cmdRefresh)
