@@ -65,3 +65,34 @@ Friend Module TestEnv
     End Function
 
 End Module
+
+''' <summary>
+''' Answers the message boxes shown while it lives, and keeps their texts.
+''' </summary>
+Friend Class MsgBoxAnswer
+    Implements IDisposable
+
+    Friend ReadOnly tsTexts As New List(Of String)
+    Private ReadOnly meAnswer As DialogResult
+    Private WithEvents moTimer As New Timer With {.Interval = 50}
+
+    Friend Sub New(ByVal eAnswer As DialogResult)
+        meAnswer = eAnswer
+        moTimer.Start()
+    End Sub
+
+    Private Sub moTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles moTimer.Tick
+        For Each oForm As Form In Application.OpenForms
+            If oForm.GetType().Name = "MessageBoxForm" AndAlso oForm.Visible Then
+                tsTexts.Add(CStr(oForm.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(oForm)))
+                oForm.DialogResult = meAnswer
+                Exit For
+            End If
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        moTimer.Dispose()
+    End Sub
+
+End Class
