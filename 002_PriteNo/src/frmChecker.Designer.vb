@@ -51,7 +51,7 @@ Partial Class frmChecker
         Me.lstInfo.View = System.Windows.Forms.View.Details
         Me.lstInfo.Location = New System.Drawing.Point(12, 72)
         Me.lstInfo.Name = "lstInfo"
-        Me.lstInfo.Size = New System.Drawing.Size(472, 168)
+        Me.lstInfo.Size = New System.Drawing.Size(472, 232)
         Me.lstInfo.TabIndex = 0
         '
         'colField
@@ -68,9 +68,9 @@ Partial Class frmChecker
         Me.lstDeps.FullRowSelect = True
         Me.lstDeps.HideSelection = False
         Me.lstDeps.View = System.Windows.Forms.View.Details
-        Me.lstDeps.Location = New System.Drawing.Point(12, 248)
+        Me.lstDeps.Location = New System.Drawing.Point(12, 312)
         Me.lstDeps.Name = "lstDeps"
-        Me.lstDeps.Size = New System.Drawing.Size(472, 136)
+        Me.lstDeps.Size = New System.Drawing.Size(472, 104)
         Me.lstDeps.TabIndex = 1
         '
         'colDep
@@ -84,7 +84,7 @@ Partial Class frmChecker
         'cmdOpen
         '
         Me.cmdOpen.FlatStyle = System.Windows.Forms.FlatStyle.System
-        Me.cmdOpen.Location = New System.Drawing.Point(12, 396)
+        Me.cmdOpen.Location = New System.Drawing.Point(12, 424)
         Me.cmdOpen.Name = "cmdOpen"
         Me.cmdOpen.Size = New System.Drawing.Size(172, 28)
         Me.cmdOpen.TabIndex = 2
@@ -94,7 +94,7 @@ Partial Class frmChecker
         'cmdClose
         '
         Me.cmdClose.FlatStyle = System.Windows.Forms.FlatStyle.System
-        Me.cmdClose.Location = New System.Drawing.Point(312, 396)
+        Me.cmdClose.Location = New System.Drawing.Point(312, 424)
         Me.cmdClose.Name = "cmdClose"
         Me.cmdClose.Size = New System.Drawing.Size(172, 28)
         Me.cmdClose.TabIndex = 3
@@ -105,7 +105,7 @@ Partial Class frmChecker
         '
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
         Me.CancelButton = Me.cmdClose
-        Me.ClientSize = New System.Drawing.Size(498, 436)
+        Me.ClientSize = New System.Drawing.Size(498, 464)
         Me.Controls.Add(Me.Panel1)
         Me.Controls.Add(Me.lstInfo)
         Me.Controls.Add(Me.lstDeps)
