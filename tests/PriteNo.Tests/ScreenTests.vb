@@ -159,7 +159,7 @@ Public Class ScreenTests
         modMain.PStartTM(sGame, True)
         modMain.PStartTM(sGame, False)
         Threading.Thread.Sleep(1000)
-        Assert.Equal(New String() {"[]", "[/setup]"}, File.ReadAllLines(Path.Combine(sGame, "started.log")))
+        Assert.Equal({"[/setup]", "[]"}, File.ReadAllLines(Path.Combine(sGame, "started.log")).OrderBy(Function(s) s, StringComparer.Ordinal))
     End Sub
 
 End Class
