@@ -110,27 +110,26 @@ Module modMain
     ''' Code, tree, category, install, start, .loc, unzip, vote, out path.
     ''' </summary>
     Private Sub PInitTypes()
-        Dim iC As TypeRess.iCateg
-        goTypes.Add("NEWS", "TMC", iC.iNoDL, False, True, False, False, False, "")
-        goTypes.Add("TUTORIAL", "TMC", iC.iNoDL, False, True, False, False, False, "")
-        goTypes.Add("WEBSITE", "TMC", iC.iNoDL, False, True, False, False, False, "")
-        goTypes.Add("VIDEO", "MEDIA", iC.iMedia, True, True, False, False, True, "[TMC]\Data\Media")
-        goTypes.Add("AUDIO", "MEDIA", iC.iMedia, True, True, False, False, True, "[TMC]\Data\Media")
-        goTypes.Add("IMAGE", "MEDIA", iC.iMedia, True, True, False, False, True, "[TMC]\Data\Media")
+        goTypes.Add("NEWS", "TMC", TypeRess.iCateg.iNoDL, False, True, False, False, False, "")
+        goTypes.Add("TUTORIAL", "TMC", TypeRess.iCateg.iNoDL, False, True, False, False, False, "")
+        goTypes.Add("WEBSITE", "TMC", TypeRess.iCateg.iNoDL, False, True, False, False, False, "")
+        goTypes.Add("VIDEO", "MEDIA", TypeRess.iCateg.iMedia, True, True, False, False, True, "[TMC]\Data\Media")
+        goTypes.Add("AUDIO", "MEDIA", TypeRess.iCateg.iMedia, True, True, False, False, True, "[TMC]\Data\Media")
+        goTypes.Add("IMAGE", "MEDIA", TypeRess.iCateg.iMedia, True, True, False, False, True, "[TMC]\Data\Media")
         Dim tsEnv() As String = {"ISLAND", "COAST", "BAY"}
         Dim tsCar() As String = {"SportCar", "CoastCar", "BayCar"}
         For i As Integer = 0 To 2
             Dim sName As String = StrConv(tsEnv(i), VbStrConv.ProperCase)
-            goTypes.Add("MAP_" & tsEnv(i), "MAP", iC.iMap, True, False, False, True, True, "[SU]\GameData\Tracks\Challenges\Downloaded")
-            goTypes.Add("SKIN_" & tsEnv(i), "SKIN", iC.iSkin, True, False, True, False, True, "[SU]\GameData\Skins\Vehicles\" & tsCar(i))
-            goTypes.Add("VEH_" & tsEnv(i), "VEH", iC.iSkin, True, False, False, True, True, "[SU]\GameData\Skins\Vehicles\" & tsCar(i))
-            goTypes.Add("MOD_" & tsEnv(i), "MOD", iC.iSkin, True, False, True, False, True, "[SU]\GameData\Skins\" & sName & "\Mod")
+            goTypes.Add("MAP_" & tsEnv(i), "MAP", TypeRess.iCateg.iMap, True, False, False, True, True, "[SU]\GameData\Tracks\Challenges\Downloaded")
+            goTypes.Add("SKIN_" & tsEnv(i), "SKIN", TypeRess.iCateg.iSkin, True, False, True, False, True, "[SU]\GameData\Skins\Vehicles\" & tsCar(i))
+            goTypes.Add("VEH_" & tsEnv(i), "VEH", TypeRess.iCateg.iSkin, True, False, False, True, True, "[SU]\GameData\Skins\Vehicles\" & tsCar(i))
+            goTypes.Add("MOD_" & tsEnv(i), "MOD", TypeRess.iCateg.iSkin, True, False, True, False, True, "[SU]\GameData\Skins\" & sName & "\Mod")
         Next
-        goTypes.Add("PANEL_IMG", "BLOC", iC.iPanel, True, False, False, True, True, "[SU]\GameData\Skins\Any\Advertisement")
-        goTypes.Add("PANEL_VID", "BLOC", iC.iPanel, True, False, False, True, True, "[SU]\GameData\Skins\Any\Advertisement")
-        goTypes.Add("PANEL_SIGN", "BLOC", iC.iPanel, True, False, False, True, True, "[SU]\GameData\Skins")
-        goTypes.Add("PANEL_BUILD", "BLOC", iC.iPanel, True, False, False, True, True, "[SU]\GameData\Skins")
-        goTypes.Add("LAYER", "", iC.iNoDL, False, False, False, False, False, "[SU]\GameData\Skins")
+        goTypes.Add("PANEL_IMG", "BLOC", TypeRess.iCateg.iPanel, True, False, False, True, True, "[SU]\GameData\Skins\Any\Advertisement")
+        goTypes.Add("PANEL_VID", "BLOC", TypeRess.iCateg.iPanel, True, False, False, True, True, "[SU]\GameData\Skins\Any\Advertisement")
+        goTypes.Add("PANEL_SIGN", "BLOC", TypeRess.iCateg.iPanel, True, False, False, True, True, "[SU]\GameData\Skins")
+        goTypes.Add("PANEL_BUILD", "BLOC", TypeRess.iCateg.iPanel, True, False, False, True, True, "[SU]\GameData\Skins")
+        goTypes.Add("LAYER", "", TypeRess.iCateg.iNoDL, False, False, False, False, False, "[SU]\GameData\Skins")
     End Sub
 #End Region
 
