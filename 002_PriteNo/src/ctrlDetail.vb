@@ -70,7 +70,7 @@ Public Class ctrlDetail
         Else
             cmdAction.Text = moTrad.Trad("CMD_START")
         End If
-        cmdAction.Enabled = moRess.isInstallable Or (moRess.iStatus = Ressource.cStatus.ciNeedUpdate And moRess.isUpdatable) Or moRess.isStartable
+        cmdAction.Enabled = FToInstall() Or moRess.isStartable
         cmdUninstall.Enabled = moRess.isUnInstallable
         cmdWeb.Enabled = moRess.sDescURL <> ""
         cmdLog.Visible = moRess.bPack
@@ -78,11 +78,18 @@ Public Class ctrlDetail
     End Sub
 
     ''' <summary>
+    ''' Not installed yet, or installed and out of date.
+    ''' </summary>
+    Private Function FToInstall() As Boolean
+        Return moRess.isInstallable Or (moRess.iStatus = Ressource.cStatus.ciNeedUpdate And moRess.isUpdatable)
+    End Function
+
+    ''' <summary>
     ''' Installs or updates the item when it can be, and starts it otherwise.
     ''' </summary>
     Public Sub cmdAction_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdAction.Click
         If moRess Is Nothing Then Exit Sub
-        If moRess.isInstallable Or (moRess.iStatus = Ressource.cStatus.ciNeedUpdate And moRess.isUpdatable) Then
+        If FToInstall() Then
             Me.Cursor = Cursors.WaitCursor
             moRess.PInstall()
             Me.Cursor = Cursors.Default
