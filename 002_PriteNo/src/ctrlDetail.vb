@@ -32,7 +32,7 @@ Public Class ctrlDetail
         End Get
         Set(ByVal Value As Ressource)
             moRess = Value
-            PInitform(False)
+            PInitform(True)
         End Set
     End Property
 

@@ -57,6 +57,12 @@ Public Class frmRankingAdm
         Timer1.Enabled = True
 
         'Récupère les rankings
+        With moPlayers
+            .iLimite(0) = txtLimGen.Text
+            .iLimite(1) = txtLimIsland.Text
+            .iLimite(2) = txtLimCoast.Text
+            .iLimite(3) = txtLimBay.Text
+        End With
         moPlayers.PImportRanks()
 
         'Sauvegarde

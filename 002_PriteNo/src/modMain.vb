@@ -23,6 +23,7 @@ Module modMain
 
 #Region "Start"
     Public Sub Main(ByVal tsArgs() As String)
+        Randomize()
         PLoad(Application.StartupPath)
         If Array.IndexOf(tsArgs, "/RANKING") >= 0 Then
             Application.Run(New frmRankingAdm(Path.Combine(goPar("AppPath"), "Data\Ranks")))

@@ -22,7 +22,11 @@ Public Class CatalogueTests
     <Fact>
     Public Sub Browse_TreeCountsAndListOfOneType()
         Dim sApp As String = FStartApp()
-        Dim sIndex As String = FRess("A1", "SKIN_BAY", "Red", sMore:="<validated>1</validated><status>1</status>") &
+        Dim sSite As String = FNewDir()
+        Directory.CreateDirectory(Path.Combine(sSite, "img"))
+        Call New Drawing.Bitmap(2, 2).Save(Path.Combine(sSite, "img", "red.png"), Drawing.Imaging.ImageFormat.Png)
+        Dim oServer = FServe(sSite)
+        Dim sIndex As String = FRess("A1", "SKIN_BAY", "Red", sMore:="<validated>1</validated><status>1</status><img_preview>http://127.0.0.1:" & oServer.iPort & "/img/red.png</img_preview>") &
             FRess("A2", "SKIN_BAY", "Blue", sMore:="<validated>1</validated><status>2</status>") &
             FRess("A3", "SKIN_BAY", "Draft", sMore:="<validated>0</validated>") & FRess("A4", "NEWS", "Hello")
         File.WriteAllText(Path.Combine(sApp, "Data", "LocalDB", "Ressources.xml"), "<index>" & sIndex & "</index>")
@@ -38,7 +42,11 @@ Public Class CatalogueTests
             Assert.Equal("Blue,Red", String.Join(",", oFrm.lvwRess.Items.Cast(Of ListViewItem).Select(Function(o) o.SubItems(1).Text).OrderBy(Function(s) s)))
             oFrm.tvwTypes.SelectedNode = oSkins.Nodes(0).Nodes(0)
             Assert.Equal("Red", oFrm.lvwRess.Items.Cast(Of ListViewItem).Single().SubItems(1).Text)
+            oFrm.lvwRess.Items(0).Selected = True
+            Assert.NotNull(oFrm.ctrlDetailRess.picLogo.Image)
+            Assert.True(File.Exists(Path.Combine(sApp, "Data", "Images", "A1.png")))
         End Using
+        oServer.Stop()
     End Sub
 
     <Fact>

@@ -18,8 +18,9 @@ Public Class RankingTests
         Try
             Using oFrm As New frmRankingAdm(Path.Combine(sApp, "Data\Ranks"))
                 oFrm.Show()
+                oFrm.txtLimIsland.Text = "40"
                 oFrm.cmdCreer.PerformClick()
-                Assert.EndsWith(": 6", oFrm.lblPlayHTTP.Text)
+                Assert.EndsWith(": 7", oFrm.lblPlayHTTP.Text)
                 Assert.EndsWith(":12", oFrm.lblPlayers.Text)
             End Using
         Finally
@@ -35,7 +36,7 @@ Public Class RankingTests
         Assert.Equal("FR", oP1.Attributes("country").Value)
         Assert.Equal("999", oP1.SelectSingleNode("env[@id='0']/@score").Value)
         Assert.Equal("1", oP1.SelectSingleNode("env[@id='1']/@rank").Value)
-        Assert.Null(oDoc.SelectSingleNode("rank/player[@name='p2']/env[@id='1']"))
+        Assert.Equal("49", oDoc.SelectSingleNode("rank/player[@name='p2']/env[@id='1']/@score").Value)
     End Sub
 
     <Fact>
