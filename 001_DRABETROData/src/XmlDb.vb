@@ -39,15 +39,16 @@ Public Class XmlDb
         moUpdateNode = Nothing
 
         Try
-            ' A missing file gives a document with only the declaration and an empty root, so
-            ' reads return no records and AddOne can still attach to the root.
+            ' A missing or unreadable file gives a document with only the declaration and an
+            ' empty root, so reads return no records and AddOne can still attach to the root.
             If IO.File.Exists(sFile) = False Then
                 InitXMLFile()
             Else
                 moXml.Load(sFile)
             End If
         Catch ex As Exception
-
+            moXml.RemoveAll()
+            InitXMLFile()
         End Try
     End Sub
 
@@ -70,6 +71,8 @@ Public Class XmlDb
         Catch ex As Exception
             ' Any request or load failure resets the document to an empty root. False tells the
             ' caller that nothing was read.
+            If loResponse IsNot Nothing Then loResponse.Close()
+            moXml.RemoveAll()
             InitXMLFile()
             Return False
         End Try

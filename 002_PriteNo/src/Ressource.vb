@@ -544,10 +544,10 @@ Public Class Ressource
     Public Function isDLable() As Boolean
         Dim bTmp As Boolean
         bTmp = goTypes.bInstall(msType)
-        If bTmp And goTypes.sOutPath(msType) Like "[TM]*" Then
-            Return goPar.Param("SUPath") <> ""
-        ElseIf bTmp And goTypes.sOutPath(msType) Like "[SU]*" Then
+        If bTmp And goTypes.sOutPath(msType).StartsWith("[TM]") Then
             Return goPar.Param("TMPath") <> ""
+        ElseIf bTmp And goTypes.sOutPath(msType).StartsWith("[SU]") Then
+            Return goPar.Param("SUPath") <> ""
         End If
         Return bTmp
     End Function
@@ -669,7 +669,7 @@ Public Class Ressource
         End If
         If (Me.isInstallable() Or Me.isUpdatable()) AndAlso IO.File.Exists(sLogFile) Then
             'Local file exist
-            msFileLocal = IO.Path.Combine(Me.sLocalPath, Me.sFile)
+            msFileLocal = IIf(Me.mbPack, Me.sPackLogFile, IO.Path.Combine(Me.sLocalPath, Me.sFile))
             mdtDateLocal = New IO.FileInfo(sLogFile).LastWriteTime
             If dtDateXMLContent > dtDateLocal Then
                 miStatus = cStatus.ciNeedUpdate
@@ -738,6 +738,7 @@ Public Class Ressource
                 mdtDateLocal = Nothing
                 msFileLocal = ""
             Catch ex As Exception
+                MsgBox(goTrad.Trad("MSG_NOUNINSTALL"), MsgBoxStyle.Critical)
             End Try
         End If
     End Sub

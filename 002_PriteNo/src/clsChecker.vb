@@ -36,7 +36,7 @@ Public Class clsChecker
 				Select Case oAtt.Name
 					' Any type other than "challenge" maps to ciUnknown.
 					Case "type" : miTypeFile = IIf(oAtt.InnerText = "challenge", TypeChallenge.ciMap, TypeChallenge.ciUnknown)
-					Case "verion" : msVer = oAtt.InnerText
+					Case "version" : msVer = oAtt.InnerText
 					Case "exever" : msExeVer = oAtt.InnerText
 				End Select
 			Next
@@ -107,12 +107,13 @@ Public Class clsChecker
 			' A later opening tag before the first closing tag replaces the earlier start.
 			If sTmp = "<header " Then iPosHead = i
 			' The 8 characters of "</header" plus ">" give the +9. Example: an opening tag at 10
-			' and a closing tag at 100 give 99 characters, covering positions 10 to 108.
+			' and a closing tag at 100 give 99 bytes, covering positions 10 to 108.
 			If sTmp = "</header" Then iLenHead = i - iPosHead + 9 : Exit For
 		Next
 		If iPosHead <> 0 And iLenHead > 0 Then
 			lFS.Position = iPosHead
-			ExtractXML = New String(lBR.ReadChars(iLenHead))
+			' iLenHead counts bytes, so the header is read as bytes and decoded as the scan reads it.
+			ExtractXML = System.Text.Encoding.UTF8.GetString(lBR.ReadBytes(iLenHead))
 		End If
 		lBR.Close() : lFS.Close()
 	End Function

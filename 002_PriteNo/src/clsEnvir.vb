@@ -76,14 +76,14 @@ Public Class clsEnvir
 		PRestore()
 		PBackup()
 
-		RaiseEvent eMsg("MSG_INSTALL", msName, sZip)
-		PExtract(Path.Combine(sDirMod, sZip))
-
-		' The marker is written only after extraction finishes. PRestore does nothing unless this
-		' file exists.
+		' The marker is written before extraction, so that the originals can be restored even when
+		' extraction stops partway. PRestore does nothing unless this file exists.
 		Dim oSW As New StreamWriter(Path.Combine(sDirBackup, "ActiveMod.txt"))
 		oSW.WriteLine(sZip)
 		oSW.Close()
+
+		RaiseEvent eMsg("MSG_INSTALL", msName, sZip)
+		PExtract(Path.Combine(sDirMod, sZip))
 
 	End Sub
 
@@ -134,24 +134,28 @@ Public Class clsEnvir
 		Dim iSize As Int16
 		Dim bData(2048 - 1) As Byte
 		Dim sFileName As String
-		Do Until oZE Is Nothing
-			sFileName = Path.GetFileName(oZE.Name)
-			' Directory entries have an empty file name and are skipped.
-			If sFileName <> String.Empty Then
-				If Path.GetExtension(LCase(sFileName)) = ".wav" Then
-					oFS = File.Create(Path.Combine(sDirEnvAudio, sFileName))
-				Else
-					oFS = File.Create(Path.Combine(sDirEnvImage, sFileName))
+		Try
+			Do Until oZE Is Nothing
+				sFileName = Path.GetFileName(oZE.Name)
+				' Directory entries have an empty file name and are skipped.
+				If sFileName <> String.Empty Then
+					If Path.GetExtension(LCase(sFileName)) = ".wav" Then
+						oFS = File.Create(Path.Combine(sDirEnvAudio, sFileName))
+					Else
+						oFS = File.Create(Path.Combine(sDirEnvImage, sFileName))
+					End If
+					Do
+						iSize = oZipS.Read(bData, 0, bData.Length)
+						If iSize > 0 Then oFS.Write(bData, 0, iSize)
+					Loop While iSize > 0
+					oFS.Close()
 				End If
-				Do
-					iSize = oZipS.Read(bData, 0, bData.Length)
-					If iSize > 0 Then oFS.Write(bData, 0, iSize)
-				Loop While iSize > 0
-				oFS.Close()
-			End If
-			oZE = oZipS.GetNextEntry()
-		Loop
-		oZipS.Close()
+				oZE = oZipS.GetNextEntry()
+			Loop
+		Finally
+			If oFS IsNot Nothing Then oFS.Close()
+			oZipS.Close()
+		End Try
 	End Sub
 
 	Private Sub PBackup()

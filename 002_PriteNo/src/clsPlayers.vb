@@ -266,7 +266,7 @@ Public Class clsPlayers
         Dim iCpt As Integer
 
         ' Construction du document Xml
-        oXmlRootElement = CType(oXmlDocument.CreateElement(1, "rank", ""), XmlNode)
+        oXmlRootElement = CType(oXmlDocument.CreateElement("rank"), XmlNode)
         oXmlAttribute = CType(oXmlDocument.CreateAttribute("date"), XmlAttribute)
         ' The saved date is today's date and not mdtDate. PLoadXML splits it on '-' into year,
         ' month and day, so the format must stay yyyy-MM-dd.
@@ -277,7 +277,7 @@ Public Class clsPlayers
 
         ' Création des noeux joueurs
         For Each oPlayer In moName.Values
-            oXmlPlayer = CType(oXmlDocument.CreateElement(1, "player", ""), XmlNode)
+            oXmlPlayer = CType(oXmlDocument.CreateElement("player"), XmlNode)
             oXmlAttribute = CType(oXmlDocument.CreateAttribute("name"), XmlAttribute)
             oXmlAttribute.InnerText = oPlayer.sName
             oXmlPlayer.Attributes.SetNamedItem(oXmlAttribute)
@@ -292,7 +292,7 @@ Public Class clsPlayers
                 ' Only environments with a positive rank are written, so a missing env element
                 ' means no rank.
                 If oPlayer(oEnvEnum) > 0 Then
-                    oXmlEnv = CType(oXmlDocument.CreateElement(1, "env", ""), XmlNode)
+                    oXmlEnv = CType(oXmlDocument.CreateElement("env"), XmlNode)
                     oXmlAttribute = CType(oXmlDocument.CreateAttribute("id"), XmlAttribute)
                     oXmlAttribute.InnerText = CStr(iCpt)
                     oXmlEnv.Attributes.SetNamedItem(oXmlAttribute)

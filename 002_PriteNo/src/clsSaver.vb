@@ -45,15 +45,22 @@ Public Class clsSaver
 		If Not Directory.Exists(sBackupDir) Then Directory.CreateDirectory(sBackupDir)
 		Dim oZip As New ZipOutputStream(File.Create(Path.Combine(sBackupDir, sZip)))
 		oZip.SetLevel(9)
-		For Each sFile As String In Directory.GetFiles(sGameDir, "*.SystemConfig.Gbx")
-			PAddFile(oZip, sFile, Path.GetFileName(sFile))
-		Next
-		For Each sFile As String In Directory.GetFiles(Path.Combine(sGameDir, "GameData\Profiles"), "*.Profile.Gbx")
-			PAddFile(oZip, sFile, Path.GetFileName(sFile))
-		Next
-		For Each sFile As String In Directory.GetFiles(Path.Combine(sGameDir, "GameData\Scores"), "*.Scores.Gbx")
-			PAddFile(oZip, sFile, Path.GetFileName(sFile))
-		Next
+		Try
+			For Each sFile As String In Directory.GetFiles(sGameDir, "*.SystemConfig.Gbx")
+				PAddFile(oZip, sFile, Path.GetFileName(sFile))
+			Next
+			For Each sFile As String In Directory.GetFiles(Path.Combine(sGameDir, "GameData\Profiles"), "*.Profile.Gbx")
+				PAddFile(oZip, sFile, Path.GetFileName(sFile))
+			Next
+			For Each sFile As String In Directory.GetFiles(Path.Combine(sGameDir, "GameData\Scores"), "*.Scores.Gbx")
+				PAddFile(oZip, sFile, Path.GetFileName(sFile))
+			Next
+		Catch ex As Exception
+			' A partial archive would stand for the day's automatic backup, so it is removed.
+			oZip.Close()
+			File.Delete(Path.Combine(sBackupDir, sZip))
+			Throw
+		End Try
 		oZip.Finish()
 		oZip.Close()
 		oZip = Nothing
@@ -65,23 +72,26 @@ Public Class clsSaver
 		Dim oZip As New ZipFile(Path.Combine(sBackupDir, sZip))
 		Dim oStream As Stream
 		Dim sEntryName As String
-		For Each oZEntry As ZipEntry In oZip
-			sEntryName = Path.GetFileName(oZEntry.Name)
-			If sEntryName = String.Empty Then
-				' Directory entries carry no file to restore
-			ElseIf sEntryName.ToLower Like "*.SystemConfig.Gbx".ToLower Then
-				oStream = oZip.GetInputStream(oZEntry)
-				' Overwrites the existing file at that path.
-				PExtract(oStream, sGameDir + "\" + sEntryName)
-			ElseIf sEntryName.ToLower Like "*.Profile.Gbx".ToLower Then
-				oStream = oZip.GetInputStream(oZEntry)
-				PExtract(oStream, Path.Combine(sGameDir, "GameData\Profiles\" + sEntryName))
-			ElseIf sEntryName.ToLower Like "*.Scores.Gbx".ToLower Then
-				oStream = oZip.GetInputStream(oZEntry)
-				PExtract(oStream, Path.Combine(sGameDir, "GameData\Scores\" + sEntryName))
-			End If
-		Next
-		oZip.Close()
+		Try
+			For Each oZEntry As ZipEntry In oZip
+				sEntryName = Path.GetFileName(oZEntry.Name)
+				If sEntryName = String.Empty Then
+					' Directory entries carry no file to restore
+				ElseIf sEntryName.ToLower Like "*.SystemConfig.Gbx".ToLower Then
+					oStream = oZip.GetInputStream(oZEntry)
+					' Overwrites the existing file at that path.
+					PExtract(oStream, sGameDir + "\" + sEntryName)
+				ElseIf sEntryName.ToLower Like "*.Profile.Gbx".ToLower Then
+					oStream = oZip.GetInputStream(oZEntry)
+					PExtract(oStream, Path.Combine(sGameDir, "GameData\Profiles\" + sEntryName))
+				ElseIf sEntryName.ToLower Like "*.Scores.Gbx".ToLower Then
+					oStream = oZip.GetInputStream(oZEntry)
+					PExtract(oStream, Path.Combine(sGameDir, "GameData\Scores\" + sEntryName))
+				End If
+			Next
+		Finally
+			oZip.Close()
+		End Try
 		oZip = Nothing
 		GC.Collect()
 		GC.WaitForPendingFinalizers()
@@ -92,6 +102,7 @@ Public Class clsSaver
 		' The whole file is read into memory, so its size must fit in an Integer.
 		Dim bData(CInt(oFS.Length) - 1) As Byte
 		oFS.Read(bData, 0, bData.Length)
+		oFS.Close()
 		Dim oZipE As New ZipEntry(sDestFile)
 		oOutZip.PutNextEntry(oZipE)
 		oOutZip.Write(bData, 0, bData.Length)
@@ -103,11 +114,15 @@ Public Class clsSaver
 		Dim iSize As Int16
 		Dim bData(2048 - 1) As Byte
 		Dim oFS As FileStream = File.Create(sDest)
-		Do
-			iSize = oStream.Read(bData, 0, bData.Length)
-			If iSize > 0 Then oFS.Write(bData, 0, iSize)
-		Loop While iSize > 0
-		oFS.Close()
+		Try
+			Do
+				iSize = oStream.Read(bData, 0, bData.Length)
+				If iSize > 0 Then oFS.Write(bData, 0, iSize)
+			Loop While iSize > 0
+		Finally
+			oFS.Close()
+			oStream.Close()
+		End Try
 	End Sub
 
 End Class

@@ -30,71 +30,74 @@ Public Class clsSimplePack
 
         oZip = New ZipFile(msZipPack)
         oWrite = New StreamWriter(msInstLog)
+        Try
 
-        'Decompacte des maps
-        If msType Like "MAP_*" Or msType = "PANEL_VID" Or msType = "PANEL_IMG" Then
-            For Each oEntr In oZip
-                ' Only the file name is kept, so folders inside the archive are flattened. Two
-                ' entries with the same name end up at one path, and the later one overwrites the
-                ' earlier.
-                sOut = Path.GetFileName(oEntr.Name.Replace("/", "\"))
-                sBase = Ressource.RealPath(goTypes.sOutPath(msType))
-                sOut = Path.Combine(sBase, sOut)
-                If moRess IsNot Nothing Then
-                    sOut = sOut.Replace("[YYYY-MM]", moRess.dtDateXMLContent.ToString("yyyy-MM"))
-                    sOut = sOut.Replace("[AUTHOR]", moRess.sAuthor)
-                End If
-                ' The check runs after the placeholders are replaced, so the final path is what
-                ' gets tested. Entries such as "..\x.dll" that resolve outside sBase are skipped
-                ' and not logged.
-                If Not IsInFolder(sBase, sOut) Then Continue For
-                oStr = oZip.GetInputStream(oEntr)
-                PExtract(oStr, sOut)
-                ' The path is logged in abstract form, and PUninstall turns it back into a real
-                ' path with RealPath.
-                oWrite.WriteLine(Ressource.AbstractPath(sOut))
-            Next
-        End If
-
-        'décompacte des véhicules
-        If msType Like "VEH_*" Then
-            For Each oEntr In oZip
-                ' In vehicle packs, .zip and .loc entries go flat into the vehicle folder. Every
-                ' other entry keeps its path from the archive under the LAYER folder.
-                If Path.GetExtension(oEntr.Name.ToLower) = ".zip" Or Path.GetExtension(oEntr.Name.ToLower) = ".loc" Then
+            'Decompacte des maps
+            If msType Like "MAP_*" Or msType = "PANEL_VID" Or msType = "PANEL_IMG" Then
+                For Each oEntr In oZip
+                    ' Only the file name is kept, so folders inside the archive are flattened. Two
+                    ' entries with the same name end up at one path, and the later one overwrites the
+                    ' earlier.
                     sOut = Path.GetFileName(oEntr.Name.Replace("/", "\"))
                     sBase = Ressource.RealPath(goTypes.sOutPath(msType))
+                    If moRess IsNot Nothing Then
+                        sBase = sBase.Replace("[YYYY-MM]", moRess.dtDateXMLContent.ToString("yyyy-MM"))
+                        sBase = sBase.Replace("[AUTHOR]", moRess.sAuthor)
+                    End If
                     sOut = Path.Combine(sBase, sOut)
-                Else
+                    ' The check runs after the placeholders are replaced, so the final path is what
+                    ' gets tested. Entries such as "..\x.dll" that resolve outside sBase are skipped
+                    ' and not logged.
+                    If Not IsInFolder(sBase, sOut) Then Continue For
+                    oStr = oZip.GetInputStream(oEntr)
+                    PExtract(oStr, sOut)
+                    ' The path is logged in abstract form, and PUninstall turns it back into a real
+                    ' path with RealPath.
+                    oWrite.WriteLine(Ressource.AbstractPath(sOut))
+                Next
+            End If
+
+            'décompacte des véhicules
+            If msType Like "VEH_*" Then
+                For Each oEntr In oZip
+                    ' In vehicle packs, .zip and .loc entries go flat into the vehicle folder. Every
+                    ' other entry keeps its path from the archive under the LAYER folder.
+                    If Path.GetExtension(oEntr.Name.ToLower) = ".zip" Or Path.GetExtension(oEntr.Name.ToLower) = ".loc" Then
+                        sOut = Path.GetFileName(oEntr.Name.Replace("/", "\"))
+                        sBase = Ressource.RealPath(goTypes.sOutPath(msType))
+                        sOut = Path.Combine(sBase, sOut)
+                    Else
+                        sOut = oEntr.Name.Replace("/", "\")
+                        sBase = Ressource.RealPath(goTypes.sOutPath("LAYER"))
+                        sOut = Path.Combine(sBase, sOut)
+                    End If
+                    If Not IsInFolder(sBase, sOut) Then Continue For
+                    oStr = oZip.GetInputStream(oEntr)
+                    PExtract(oStr, sOut)
+                    oWrite.WriteLine(Ressource.AbstractPath(sOut))
+                Next
+            End If
+
+            'Decompacte des panels signes...
+            If msType = "PANEL_SIGN" Or msType = "PANEL_BUILD" Then
+                For Each oEntr In oZip
                     sOut = oEntr.Name.Replace("/", "\")
                     sBase = Ressource.RealPath(goTypes.sOutPath("LAYER"))
                     sOut = Path.Combine(sBase, sOut)
-                End If
-                If Not IsInFolder(sBase, sOut) Then Continue For
-                oStr = oZip.GetInputStream(oEntr)
-                PExtract(oStr, sOut)
-                oWrite.WriteLine(Ressource.AbstractPath(sOut))
-            Next
-        End If
-
-        'Decompacte des panels signes...
-        If msType = "PANEL_SIGN" Or msType = "PANEL_BUILD" Then
-            For Each oEntr In oZip
-                sOut = oEntr.Name.Replace("/", "\")
-                sBase = Ressource.RealPath(goTypes.sOutPath("LAYER"))
-                sOut = Path.Combine(sBase, sOut)
-                If Not IsInFolder(sBase, sOut) Then Continue For
-                oStr = oZip.GetInputStream(oEntr)
-                PExtract(oStr, sOut)
-                oWrite.WriteLine(Ressource.AbstractPath(sOut))
-            Next
-        End If
-        ' Fermer le fichier log
-        oWrite.Close()
-        oWrite = Nothing
-        ' libérer le fichier zip
-        oZip.Close()
-        oZip = Nothing
+                    If Not IsInFolder(sBase, sOut) Then Continue For
+                    oStr = oZip.GetInputStream(oEntr)
+                    PExtract(oStr, sOut)
+                    oWrite.WriteLine(Ressource.AbstractPath(sOut))
+                Next
+            End If
+        Finally
+            ' Fermer le fichier log
+            oWrite.Close()
+            oWrite = Nothing
+            ' libérer le fichier zip
+            oZip.Close()
+            oZip = Nothing
+        End Try
     End Sub
 
     ''' <summary>
@@ -140,14 +143,17 @@ Public Class clsSimplePack
         Dim oOutStream As FileStream
 
         oOutStream = File.Create(sDest)
-        Do
-            iSize = oStream.Read(aiData, 0, aiData.Length)
-            If iSize > 0 Then
-                oOutStream.Write(aiData, 0, iSize)
-            End If
-        Loop While iSize > 0
-        oOutStream.Close()
-        oOutStream = Nothing
+        Try
+            Do
+                iSize = oStream.Read(aiData, 0, aiData.Length)
+                If iSize > 0 Then
+                    oOutStream.Write(aiData, 0, iSize)
+                End If
+            Loop While iSize > 0
+        Finally
+            oOutStream.Close()
+            oOutStream = Nothing
+        End Try
     End Sub
 
     ''' <summary>

@@ -14,7 +14,7 @@ Public Class clsTMCacheFile
     Private msType As String
 
     ''' <summary>
-    ''' Cache names look like "&lt;prefix&gt;_&lt;url-encoded path&gt;". Splitting at the first "_"
+    ''' Cache file names look like "&lt;prefix&gt;_&lt;url-encoded path&gt;". Splitting at the first "_"
     ''' only keeps underscores inside the path. For example, "12_Vehicles%5cBayCar%5ca.zip" becomes
     ''' "Vehicles\BayCar\a.zip". Names without "_" throw and are skipped.
     ''' </summary>
@@ -22,7 +22,7 @@ Public Class clsTMCacheFile
         Dim aRetour As New ArrayList
         For Each sFile As String In System.IO.Directory.GetFiles(sRootCache)
             Try
-                sFile = sFile.Split("_".ToCharArray, 2)(1)
+                sFile = Path.GetFileName(sFile).Split("_".ToCharArray, 2)(1)
                 aRetour.Add(System.Web.HttpUtility.UrlDecode(sFile))
             Catch ex As Exception
 

@@ -21,9 +21,9 @@ Public Class clsTMFile
         If _SourceFile.ToLower Like "*\cache\*" Then
             _FormatFile = iFormat.iCache
             Try
-                ' Cache names are decoded the same way as in GetCacheSkins. A name without "_"
-                ' keeps the full path.
-                _FilePath = sFile.Split("_".ToCharArray, 2)(1)
+                ' Cache names are decoded the same way as in GetCacheSkins, from the name after the
+                ' last folder separator. A name without "_" keeps the full path.
+                _FilePath = sFile.Substring(sFile.LastIndexOfAny(New Char() {"\"c, "/"c}) + 1).Split("_".ToCharArray, 2)(1)
                 _FilePath = HttpUtility.UrlDecode(_FilePath)
             Catch ex As Exception
                 _FilePath = sFile

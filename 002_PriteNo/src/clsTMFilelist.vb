@@ -34,6 +34,7 @@ Public Class clsTMFilelist
             _oListe.Add(oFileToAdd)
             oRet.Add(oFileToAdd)
 		Next
+		oZip.Close()
 		Return oRet
 	End Function
 

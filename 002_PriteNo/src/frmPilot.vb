@@ -224,6 +224,7 @@ Public Class frmPilot
             ctrlDetailRess.Ressource = Nothing
             lvwRess.Items.Clear()
             Try
+                If Me.panTypeImg.BackgroundImage IsNot Nothing Then Me.panTypeImg.BackgroundImage.Dispose()
                 Me.panTypeImg.BackgroundImage = Nothing
                 Me.panTypeImg.BackgroundImage = Image.FromFile(goListImg("ROOT"))
             Catch ex As Exception
@@ -253,6 +254,7 @@ Public Class frmPilot
         End Select
         PLoadList(oFilter)
         Try
+            If Me.panTypeImg.BackgroundImage IsNot Nothing Then Me.panTypeImg.BackgroundImage.Dispose()
             Me.panTypeImg.BackgroundImage = Nothing
             Me.panTypeImg.BackgroundImage = Image.FromFile(goListImg(sType))
         Catch ex As Exception

@@ -81,16 +81,18 @@ Public Class frmSaver
                            ByVal sSelConf As String _
                        )
         ' The list holds bare file names, so every handler rebuilds the full path from BackupPath.
-        ' GetFiles throws when sPath is empty or does not exist.
+        ' An empty or missing folder leaves the list empty. sSelConf names the backup to select.
         Dim oItem As ListViewItem
         Dim sFile As String
 
         'Suppression liste
         oList.Items.Clear()
+        If Not Directory.Exists(sPath) Then Return
 
         'Chargements des confs dans la liste
         For Each sFile In Directory.GetFiles(sPath, "*.zip")
             oItem = oList.Items.Add(Path.GetFileName(sFile))
+            oItem.Selected = (oItem.Text = sSelConf)
         Next
     End Sub
 

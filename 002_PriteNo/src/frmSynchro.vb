@@ -274,30 +274,36 @@ Partial Public Class frmSynchro
         Dim oResp As Net.HttpWebResponse
 
         sNewAppPath = IO.Path.Combine(goPar.Param("AppPath"), "Patch_TMCP.exe")
-        oOutFile = New IO.FileStream(sNewAppPath, IO.FileMode.Create)
-        oReq = Net.HttpWebRequest.Create(sURL)
-        oResp = oReq.GetResponse
-        oCurr = oReq.GetResponse.GetResponseStream
-        iTotalToLoad = oResp.ContentLength
-        Do
-            iRead = oCurr.Read(arrBuffer, 0, 1000)
-            oOutFile.Write(arrBuffer, 0, iRead)
+        ' A network or disk error gives "", which the caller reports as a failed download.
+        Try
+            oOutFile = New IO.FileStream(sNewAppPath, IO.FileMode.Create)
+            oReq = Net.HttpWebRequest.Create(sURL)
+            oResp = oReq.GetResponse
+            oCurr = oReq.GetResponse.GetResponseStream
+            iTotalToLoad = oResp.ContentLength
+            Do
+                iRead = oCurr.Read(arrBuffer, 0, 1000)
+                oOutFile.Write(arrBuffer, 0, iRead)
 
-            'Calcul du compteur à afficher
-            If iTotalLoaded + iRead <= iTotalToLoad Then
-                iTotalLoaded = iTotalLoaded + iRead
-            Else
-                iTotalLoaded = iTotalToLoad
-            End If
+                'Calcul du compteur à afficher
+                If iTotalLoaded + iRead <= iTotalToLoad Then
+                    iTotalLoaded = iTotalLoaded + iRead
+                Else
+                    iTotalLoaded = iTotalToLoad
+                End If
 
-            'Rafraichissement immédiat de l'IHM (pas toutes les itérations)
-            If oDateAct.AddSeconds(0.25) < Now() Then
-                oDateAct = Now()
-                Application.DoEvents()
-                ChangeStatus(moTrad.Trad("LIB_DL_EXE", New String() {100 * iTotalLoaded \ iTotalToLoad}))
-            End If
-        Loop While iRead
-        oCurr.Close()
+                'Rafraichissement immédiat de l'IHM (pas toutes les itérations)
+                If oDateAct.AddSeconds(0.25) < Now() Then
+                    oDateAct = Now()
+                    Application.DoEvents()
+                    ChangeStatus(moTrad.Trad("LIB_DL_EXE", New String() {100 * iTotalLoaded \ iTotalToLoad}))
+                End If
+            Loop While iRead
+            oCurr.Close()
+        Catch ex As Exception
+            If oOutFile IsNot Nothing Then oOutFile.Close()
+            Return ""
+        End Try
         oOutFile.Close()
 
         Return sNewAppPath
@@ -308,7 +314,7 @@ Partial Public Class frmSynchro
         Dim oXmlDB As New XmlDb("index", "ress")
         Dim oRessUpd As Ressource
         Dim oRess As Ressource
-        oXmlDB.InitWriteFromURL(sURL)
+        If Not oXmlDB.InitWriteFromURL(sURL) Then Return False
         For Each oXmlNode In oXmlDB.ReadAll("")
             oRessUpd = New Ressource
             oRessUpd.LoadOneXML(sFlux, oXmlNode)

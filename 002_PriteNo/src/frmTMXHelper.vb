@@ -97,10 +97,9 @@ Public Class frmTMXHelper
                 sData = sData.Replace("http://sunrise.tm-exchange.com/get.aspx?action=trackgbx&id=", "")
             End If
 
-            If bValidTracks Then
-                ' CInt needs the remainder to be a plain integer, so anything left after the id
-                ' makes it throw.
-                Dim iId As Integer = CInt(sData)
+            ' The id is the digits that follow the prefix; a query or text after them is dropped.
+            Dim iId As Integer
+            If bValidTracks AndAlso Integer.TryParse(System.Text.RegularExpressions.Regex.Match(sData, "^\d+").Value, iId) Then
                 Me.PInstall(iId)
             Else
                 MsgBox(moTrad.Trad("MSG_NOURL"), MsgBoxStyle.Exclamation)
@@ -131,10 +130,11 @@ Public Class frmTMXHelper
             For Each itmX As ListViewItem In lstMap.SelectedItems
                 Try
                     ' SubItems(3) is the zero-width file column holding the full path. If the
-                    ' delete throws, Remove is skipped and the row stays listed.
+                    ' delete throws, Remove is skipped, the row stays listed and the user is told.
                     File.Delete(itmX.SubItems(3).Text)
                     lstMap.Items.Remove(itmX)
                 Catch ex As Exception
+                    MsgBox(moTrad.Trad("MSG_NOUNINSTALL"), MsgBoxStyle.Critical)
                 End Try
             Next
             ' The log is rewritten from whatever rows remain, including ones whose delete failed.
