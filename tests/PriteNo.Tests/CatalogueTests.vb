@@ -138,6 +138,8 @@ Public Class CatalogueTests
             Dim sSkin As String = Path.Combine(sGame, "GameData", "Skins", "Vehicles", "CoastCar", "red.zip")
             Assert.Equal("skin", File.ReadAllText(sSkin))
             Assert.Equal(sUrl, File.ReadAllText(sSkin & ".loc"))
+            modMain.goPar("SUPath") = ""
+            Assert.False(oRess.isDLable())
         Finally
             oServer.Stop()
         End Try
@@ -187,6 +189,16 @@ Public Class CatalogueTests
             Assert.Equal("Red v2", oRess.sName)
             Assert.Equal(Ressource.cStatus.ciNeedUpdate, oRess.iStatus)
             Assert.Equal(Ressource.cStatus.ciPresent, modMain.goDBRess.GetOneRess("A000008").iStatus)
+
+            PWrite(Path.Combine(sSite, "master.xml"), "<master><info><type>EXE</type><version>999.0</version><dl_url>" & sUrl & "setup.exe</dl_url></info></master>")
+            Using oFrm As New frmSynchro()
+                oFrm.oDBRess = modMain.goDBRess
+                oFrm.sMasterURL = modMain.goPar("MasterList")
+                oFrm.Show()
+                oFrm.cmdOK.PerformClick()
+                Assert.Equal("Synchronisation stopped.", oFrm.lstDL.Items(oFrm.lstDL.Items.Count - 1).Text)
+                Assert.True(oFrm.cmdCancel.Enabled)
+            End Using
         Finally
             oServer.Stop()
         End Try

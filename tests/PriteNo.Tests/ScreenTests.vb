@@ -89,6 +89,13 @@ Public Class ScreenTests
             Assert.Equal(0, oFrm.lstConf.Items.Count)
             Assert.Empty(Directory.GetFiles(modMain.goPar("BackupPath")))
         End Using
+        modMain.goPar("BackupPath") = Path.Combine(FNewDir(), "gone")
+        Using oFrm As New frmSaver(sGame)
+            oFrm.Show()
+            Assert.Equal(0, oFrm.lstConf.Items.Count)
+            oFrm.cmdBackup.PerformClick()
+            Assert.Equal(1, oFrm.lstConf.Items.Count)
+        End Using
     End Sub
 
     <Fact>
@@ -119,6 +126,7 @@ Public Class ScreenTests
         Dim sSite As String = FNewDir()
         PWrite(Path.Combine(sSite, "tracks", "12.Gbx"), "x<header type=""challenge""><ident name=""Loop%20One"" author=""bob""/></header>BINARYDATA")
         PWrite(Path.Combine(sSite, "tracks", "13.Gbx"), "x<header type=""challenge""><ident name=""Loop%20Two"" author=""amy""/></header>BINARYDATA")
+        PWrite(Path.Combine(sSite, "tracks", "14.Gbx"), "x<header type=""challenge""><ident name=""Loop%20Three"" author=""amy""/></header>BINARYDATA")
         Dim sGame As String = FNewDir()
         Directory.CreateDirectory(Path.Combine(sGame, "GameData", "Tracks", "Challenges"))
         FStartApp(FParam("SUPath", sGame))
@@ -130,8 +138,9 @@ Public Class ScreenTests
                 PDrop(oFrm, "http://sunrise.tm-exchange.com/main.aspx?action=trackshow&id=12")
                 PDrop(oFrm, "http://sunrise.tm-exchange.com/get.aspx?action=trackgbx&id=13")
                 PDrop(oFrm, "http://example.org/track/14")
+                PDrop(oFrm, "http://sunrise.tm-exchange.com/get.aspx?action=trackgbx&id=14&lang=en")
                 Assert.Single(oBox.tsTexts)
-                Assert.Equal("Loop Two,Loop One", String.Join(",", oFrm.lstMap.Items.Cast(Of ListViewItem).Select(Function(o) o.Text)))
+                Assert.Equal("Loop Three,Loop Two,Loop One", String.Join(",", oFrm.lstMap.Items.Cast(Of ListViewItem).Select(Function(o) o.Text)))
                 Dim sTrack As String = Path.Combine(sGame, "GameData", "Tracks", "Challenges", "Loop One.Challenge.Gbx")
                 Assert.True(File.Exists(sTrack))
 
@@ -142,7 +151,7 @@ Public Class ScreenTests
                 Assert.False(File.Exists(sTrack))
             End Using
             Using oFrm As New frmTMXHelper("")
-                Assert.Equal("Loop Two", oFrm.lstMap.Items.Cast(Of ListViewItem).Single().Text)
+                Assert.Equal("Loop Three,Loop Two", String.Join(",", oFrm.lstMap.Items.Cast(Of ListViewItem).Select(Function(o) o.Text)))
             End Using
         Finally
             Net.WebRequest.DefaultWebProxy = Nothing

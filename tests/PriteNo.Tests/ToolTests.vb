@@ -5,7 +5,7 @@ Imports PriteNo
 ''' </summary>
 Public Class ToolTests
 
-    Private Const csTrack As String = "GBX<header type=""challenge"" exever=""2.11""><ident uid=""u1"" name=""Sunny%20Loop"" author=""bob""/>" &
+    Private Const csTrack As String = "GBX<header type=""challenge"" version=""5"" exever=""2.11""><ident uid=""u1"" name=""Sunny%20Loop"" author=""zoé""/>" &
         "<desc envir=""Bay"" mood=""Day"" type=""Race"" nlaps=""{0}"" price=""1234""/><times bronze=""60000"" silver=""50000"" gold=""45000"" authortime=""65432""/>" &
         "<deps><dep file=""Vehicles\BayCar\blue.zip""/><dep file=""Vehicles\BayCar\red.zip""/><dep file=""Vehicles\BayCar\none.zip""/></deps></header>BINARYDATA"
 
@@ -21,11 +21,12 @@ Public Class ToolTests
         PWrite(Path.Combine(sGame, "GameData", "Cache", "12_Vehicles%5cBayCar%5cred.zip"), "")
         Dim sTrack As String = Path.Combine(sGame, "t.Challenge.Gbx")
         File.WriteAllText(sTrack, String.Format(csTrack, "3"))
-        Using oFrm As New frmChecker(sGame)
+        Using oFrm As New frmChecker(sGame), oBox As New MsgBoxAnswer(DialogResult.OK)
             oFrm.sFile = sTrack
             oFrm.Show()
             Dim tsInfo() As String = FValues(oFrm.lstInfo)
             Assert.Contains("Name=Sunny Loop", tsInfo)
+            Assert.Contains("Author=zoé", tsInfo)
             Assert.Contains("Environment=Bay", tsInfo)
             Assert.Contains("Author time=1:05.432", tsInfo)
             Assert.Contains("Bronze=1:00.000", tsInfo)
@@ -39,6 +40,7 @@ Public Class ToolTests
         File.WriteAllText(sTrack, String.Format(csTrack, "many"))
         Dim oMap As New clsChecker(sTrack)
         Assert.Equal("Sunny Loop", oMap.sName)
+        Assert.Equal("5", oMap.sVer)
         Assert.Equal("Bay", oMap.sEnv)
         Assert.Equal(0, oMap.iCost)
         Assert.Equal(Date.MinValue, oMap.dtGold)
@@ -48,7 +50,7 @@ Public Class ToolTests
     <Fact>
     Public Sub Grabber_GrabsACacheSkinOnce_ThenUngrabsIt()
         FStartApp()
-        Dim sGame As String = FNewDir()
+        Dim sGame As String = Path.Combine(FNewDir(), "my_game")
         PWrite(Path.Combine(sGame, "GameData", "Cache", "12_Vehicles%5cBayCar%5cred.zip"), "old")
         PWrite(Path.Combine(sGame, "GameData", "Cache", "13_Vehicles%5cBayCar%5cred.zip"), "new")
         File.SetLastWriteTime(Path.Combine(sGame, "GameData", "Cache", "12_Vehicles%5cBayCar%5cred.zip"), New Date(2020, 1, 1))
@@ -79,6 +81,10 @@ Public Class ToolTests
         PWrite(Path.Combine(sImage, "sky.dds"), "sky")
         PWrite(Path.Combine(sSound, "wind.wav"), "wind")
         PZip(Path.Combine(sGame, "GameData", "Skins", "Bay", "Mod", "night.zip"), "sky.dds", "rain.WAV")
+        Dim sBroken As String = Path.Combine(sGame, "GameData", "Skins", "Bay", "Mod", "broken.zip")
+        PZip(sBroken, "sky.dds", "moon.dds")
+        Dim ab() As Byte = File.ReadAllBytes(sBroken)
+        File.WriteAllBytes(sBroken, ab.Take(Text.Encoding.ASCII.GetString(ab).IndexOf("PK" & Chr(3) & Chr(4), 4) + 10).ToArray())
         Using oFrm As New frmModer(sGame)
             oFrm.Show()
             oFrm.cboEnv.SelectedItem = "Bay"
@@ -94,6 +100,12 @@ Public Class ToolTests
             Assert.Equal({"wind.wav"}, Directory.GetFiles(sSound).Select(Function(s) Path.GetFileName(s)).ToArray())
             oFrm.cmdPurge.PerformClick()
             Assert.False(Directory.Exists(Path.Combine(sGame, "DMS_Backup", "Bay")))
+            Assert.Equal("sky", File.ReadAllText(Path.Combine(sImage, "sky.dds")))
+
+            oFrm.lstMods.SelectedItem = "broken.zip"
+            oFrm.cmdInstall.PerformClick()
+            Assert.Equal("sky.dds", File.ReadAllText(Path.Combine(sImage, "sky.dds")))
+            oFrm.cmdRestore.PerformClick()
             Assert.Equal("sky", File.ReadAllText(Path.Combine(sImage, "sky.dds")))
         End Using
     End Sub
