@@ -191,27 +191,21 @@ Public Class CatalogueTests
             Assert.Equal(Ressource.cStatus.ciPresent, modMain.goDBRess.GetOneRess("A000008").iStatus)
 
             PWrite(Path.Combine(sSite, "master.xml"), "<master><info><type>EXE</type><version>999.0</version><dl_url>" & sUrl & "setup.exe</dl_url></info></master>")
-            Using oFrm As New frmSynchro()
-                oFrm.oDBRess = modMain.goDBRess
-                oFrm.sMasterURL = modMain.goPar("MasterList")
-                oFrm.Show()
-                oFrm.cmdOK.PerformClick()
-                Assert.Equal("Synchronisation stopped.", oFrm.lstDL.Items(oFrm.lstDL.Items.Count - 1).Text)
-                Assert.True(oFrm.cmdCancel.Enabled)
-            End Using
+            PSynchro("Synchronisation stopped.")
         Finally
             oServer.Stop()
         End Try
     End Sub
 
-    Private Sub PSynchro()
+    Private Sub PSynchro(Optional ByVal sLast As String = "Synchronisation finished")
         modMain.goPar("LastFusion") = "2000-01-01"
         Using oFrm As New frmSynchro()
             oFrm.oDBRess = modMain.goDBRess
             oFrm.sMasterURL = modMain.goPar("MasterList")
             oFrm.Show()
             oFrm.cmdOK.PerformClick()
-            Assert.Equal("Synchronisation finished", oFrm.lstDL.Items(oFrm.lstDL.Items.Count - 1).Text)
+            Assert.Equal(sLast, oFrm.lstDL.Items(oFrm.lstDL.Items.Count - 1).Text)
+            Assert.True(oFrm.cmdCancel.Enabled)
         End Using
     End Sub
 
