@@ -38,7 +38,7 @@ Public Class frmPilot
                 Me.Text = Me.Text & " - ADMIN"
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 
