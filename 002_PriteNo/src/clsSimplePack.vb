@@ -162,18 +162,22 @@ Public Class clsSimplePack
     Public Sub PUninstall()
         Dim oLeturn As StreamReader
         Dim sLine As String
+        Dim bFailed As Boolean = False
         oLeturn = New StreamReader(Path.Combine(goPar.Param("LogPath"), msInstLog))
-        ' After the last line, one more pass runs with Nothing. Every delete error, including that
-        ' pass, is ignored so that a missing file does not stop the rest.
+        ' After the last line, one more pass runs with Nothing. No delete error, including that
+        ' pass, stops the rest; a file that is still there afterwards counts as a failure.
         Do
             sLine = oLeturn.ReadLine
             Try
                 File.Delete(Ressource.RealPath(sLine))
             Catch ex As Exception
+                If sLine IsNot Nothing AndAlso File.Exists(Ressource.RealPath(sLine)) Then bFailed = True
             End Try
         Loop Until sLine Is Nothing
         oLeturn.Close()
         oLeturn = Nothing
+        ' The log is kept, so the pack stays installed and the caller reports the failure.
+        If bFailed Then Throw New IOException(msInstLog)
 
         ' Runs pending finalizers so that file handles not yet released do not block deleting the
         ' log.
