@@ -139,6 +139,7 @@ Partial Public Class frmSynchro
         Dim listURL As New ArrayList
         Dim listCodes As New ArrayList
         Dim i As Integer
+        Dim bListKO As Boolean = False
 
         AddAction(moTrad.Trad("MSG_START"))
         oDateUpd = FDate(goPar.Param("LastFusion"))
@@ -231,6 +232,7 @@ Partial Public Class frmSynchro
                         ChangeStatus(moTrad.Trad("LIB_OK"))
                     Else
                         ChangeStatus(moTrad.Trad("LIB_KO"))
+                        bListKO = True
                     End If
                 End If
             Next
@@ -255,7 +257,8 @@ Partial Public Class frmSynchro
         End If
 
         AddAction(moTrad.Trad("MSG_OK"))
-        goPar.Param("LastFusion") = Now().ToString("yyyy-MM-dd")
+        ' A list that could not be read keeps the date, so the next synchronisation reads it again.
+        If Not bListKO Then goPar.Param("LastFusion") = Now().ToString("yyyy-MM-dd")
         Return True
 
     End Function

@@ -190,6 +190,10 @@ Public Class CatalogueTests
             Assert.Equal(Ressource.cStatus.ciNeedUpdate, oRess.iStatus)
             Assert.Equal(Ressource.cStatus.ciPresent, modMain.goDBRess.GetOneRess("A000008").iStatus)
 
+            PWrite(Path.Combine(sSite, "root.xml"), "<root><index><date>2026-12-01</date><url>" & sUrl & "list2.xml</url></index></root>")
+            PSynchro()
+            Assert.Equal("2000-01-01", modMain.goPar("LastFusion"))
+
             PWrite(Path.Combine(sSite, "master.xml"), "<master><info><type>EXE</type><version>999.0</version><dl_url>" & sUrl & "setup.exe</dl_url></info></master>")
             PSynchro("Synchronisation stopped.")
         Finally
