@@ -129,12 +129,13 @@ Public Class clsEnvir
 	''' </summary>
 	Private Sub PExtract(ByVal sFile As String)
 		Dim oZipS As New ZipInputStream(File.OpenRead(sFile))
-		Dim oZE As ZipEntry = oZipS.GetNextEntry
+		Dim oZE As ZipEntry
 		Dim oFS As FileStream
 		Dim iSize As Int16
 		Dim bData(2048 - 1) As Byte
 		Dim sFileName As String
 		Try
+			oZE = oZipS.GetNextEntry
 			Do Until oZE Is Nothing
 				sFileName = Path.GetFileName(oZE.Name)
 				' Directory entries have an empty file name and are skipped.
