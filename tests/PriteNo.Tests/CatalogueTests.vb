@@ -115,6 +115,8 @@ Public Class CatalogueTests
             Assert.Equal(2, File.ReadAllLines(Path.Combine(sApp, "Data", "Log", "A9.txt")).Length)
             Assert.False(File.Exists(Path.Combine(sApp, "Data", "Log", "pack.zip")))
 
+            ' A check finds the pack through its log, so the uninstall still goes through the log.
+            oRess.PCheck()
             oRess.PUninstall()
             Assert.Equal(Ressource.cStatus.ciPresent, oRess.iStatus)
             Assert.Equal({"Mine.Challenge.Gbx"}, Directory.GetFiles(sMaps).Select(Function(s) Path.GetFileName(s)).ToArray())
