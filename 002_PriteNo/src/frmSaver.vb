@@ -112,7 +112,13 @@ Public Class frmSaver
         clsSaver.sBackupDir = goPar.Param("BackupPath")
         clsSaver.sGameDir = goPar.Param("SUPath")
 
-        clsSaver.PBackup(sFile)
+        ' A game folder that is not set or lacks the profiles or scores folder shows MSG_NOBACKUP;
+        ' PBackup leaves no partial archive.
+        Try
+            clsSaver.PBackup(sFile)
+        Catch ex As Exception
+            MsgBox(moTrad.Trad("MSG_NOBACKUP"), MsgBoxStyle.Critical)
+        End Try
 
         'Reinitialisation conf
         PInitConf(goPar.Param("BackupPath"), Me.lstConf, sFile)

@@ -96,6 +96,14 @@ Public Class ScreenTests
             oFrm.cmdBackup.PerformClick()
             Assert.Equal(1, oFrm.lstConf.Items.Count)
         End Using
+        modMain.goPar("BackupPath") = FNewDir()
+        modMain.goPar("SUPath") = FGameWithConfigs()
+        Using oFrm As New frmSaver(sGame), oBox As New MsgBoxAnswer(DialogResult.OK)
+            oFrm.Show()
+            oFrm.cmdBackup.PerformClick()
+            Assert.Single(oBox.tsTexts)
+            Assert.Empty(Directory.GetFiles(modMain.goPar("BackupPath")))
+        End Using
     End Sub
 
     <Fact>
