@@ -86,7 +86,10 @@ Public Class frmPilot
             For Each oItem In tlbOutils.Buttons
                 If Not oItem.Tag Is Nothing Then
                     oItem.ToolTipText = oTradLocal.Trad("MNU_" & oItem.Tag)
-                    imgToolbar.Images.Add(Image.FromFile(goListImg("TOOL_" & oItem.Tag)))
+                    ' The list keeps a copy, so the icon file is released at once.
+                    Using oImg As Image = Image.FromFile(goListImg("TOOL_" & oItem.Tag))
+                        imgToolbar.Images.Add(New Bitmap(oImg))
+                    End Using
                     oItem.ImageIndex = imgToolbar.Images.Count - 1
                 End If
             Next
