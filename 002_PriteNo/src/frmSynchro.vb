@@ -185,7 +185,13 @@ Partial Public Class frmSynchro
                                     Dim ProcessStartInfo1 As New ProcessStartInfo
                                     ProcessStartInfo1.FileName = msResetApp
                                     ProcessStartInfo1.Arguments = "/S"
-                                    Process.Start(ProcessStartInfo1)
+                                    Try
+                                        Process.Start(ProcessStartInfo1)
+                                    Catch ex As Exception
+                                        ChangeStatus(moTrad.Trad("LIB_KO"))
+                                        AddAction(moTrad.Trad("ERR_FATAL"))
+                                        Return False
+                                    End Try
                                     End
                                 End If
                             End If

@@ -198,6 +198,8 @@ Public Class CatalogueTests
 
             PWrite(Path.Combine(sSite, "master.xml"), "<master><info><type>EXE</type><version>999.0</version><dl_url>" & sUrl & "setup.exe</dl_url></info></master>")
             PSynchro("Synchronisation stopped.")
+            PWrite(Path.Combine(sSite, "setup.exe"), "not a program")
+            PSynchro("Synchronisation stopped.")
         Finally
             oServer.Stop()
         End Try
