@@ -1,7 +1,6 @@
 Option Strict Off
 Option Explicit On
 Imports System.Xml
-Imports drabetro.data.xmldb
 
 ''' <summary>
 ''' Maps the first attribute of each "text" element in a "lang" file to that element's text.

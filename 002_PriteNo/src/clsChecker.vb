@@ -3,8 +3,6 @@ Imports ICSharpCode.SharpZipLib.Zip
 Imports System.IO
 Imports System.Xml
 Imports System.web
-Imports System.Data.SqlClient
-Imports DRABETROLibrary.Data.Specialized
 
 ''' <summary>
 ''' Reads the header block of a track file and exposes its fields. Fields absent from the header

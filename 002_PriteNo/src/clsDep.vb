@@ -1,7 +1,6 @@
 Imports System.IO
 Imports ICSharpCode.SharpZipLib
 Imports ICSharpCode.SharpZipLib.Zip
-Imports ICSharpCode.SharpZipLib.Checksums
 
 ''' <summary>
 ''' A track dependency file, looked up first in the skins folder and then in the cache.

@@ -1,7 +1,6 @@
 Imports System.IO
 Imports ICSharpCode.SharpZipLib
 Imports ICSharpCode.SharpZipLib.Zip
-Imports ICSharpCode.SharpZipLib.Checksums
 
 ''' <summary>
 ''' Zips the game's config, profile and score files, and restores them back to their folders by

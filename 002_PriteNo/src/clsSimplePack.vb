@@ -1,5 +1,3 @@
-Imports SDST = DRABETROLibrary.Trackmania
-Imports SDSTTool = DRABETROLibrary.Trackmania.FolderTransfer
 Imports System.IO
 Imports ICSharpCode.SharpZipLib.Zip
 Imports System.Web

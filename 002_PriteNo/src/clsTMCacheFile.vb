@@ -1,4 +1,3 @@
-Imports DRABETROLibrary.Trackmania
 Imports System.IO
 Imports System.Web
 Imports System.Text

@@ -1,4 +1,3 @@
-Imports DRABETROLibrary.Trackmania
 Imports System.IO
 Imports ICSharpCode.SharpZipLib.Zip
 Imports System.Web
