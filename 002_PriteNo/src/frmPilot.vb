@@ -22,8 +22,7 @@ Public Class frmPilot
 
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
         MyBase.WndProc(m)
-        ' WM_QUERYENDSESSION
-        If m.Msg = 17 Then
+        If m.Msg = WM_QUERYENDSESSION Then
             PQuitter()
         End If
     End Sub
@@ -195,13 +194,13 @@ Public Class frmPilot
                 ' Enfant Récent
                 If goTypes.iNbNew(sCode) > 0 Then
                     Dim oNewNode As New TreeNode(moTrad.Trad("NEW") & " - " & goTypes.iNbNew(sCode))
-                    oNewNode.Tag = sCode & 1 '1 = RESS_STATUS_New
+                    oNewNode.Tag = sCode & Ressource.cStatus.ciNew
                     oNode.Nodes.Add(oNewNode)
                 End If
                 ' Enfant à valider
                 If goTypes.iNbUpdate(sCode) > 0 Then
                     Dim oUpdateNode As New TreeNode(moTrad.Trad("UPDT") & " - " & goTypes.iNbUpdate(sCode))
-                    oUpdateNode.Tag = sCode & 5 '5 = RESS_STATUS_Update
+                    oUpdateNode.Tag = sCode & Ressource.cStatus.ciNeedUpdate
                     oNode.Nodes.Add(oUpdateNode)
                 End If
                 ' Enfant Non validé

@@ -30,15 +30,16 @@ Public Class frmSaver
     End Sub
 
     ''' <summary>
-    ''' On intercepte le message 17
+    ''' On intercepte le message WM_QUERYENDSESSION
     ''' </summary>
     ''' <remarks></remarks>
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
-        ' The base handling runs first, then PQuitter is called for every message 17 received.
+        ' The base handling runs first, then PQuitter is called for every WM_QUERYENDSESSION
+        ' received.
         MyBase.WndProc(m)
 
         Select Case m.Msg
-            Case 17
+            Case WM_QUERYENDSESSION
                 PQuitter()
         End Select
     End Sub

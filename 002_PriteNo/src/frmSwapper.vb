@@ -32,9 +32,9 @@ Public Class frmSwapper
 
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
         MyBase.WndProc(m)
-        ' &H11 is WM_QUERYENDSESSION, sent when Windows is ending the session. The base handler
-        ' runs first, then the form quits.
-        If (m.Msg = &H11) Then
+        ' WM_QUERYENDSESSION is sent when Windows is ending the session. The base handler runs
+        ' first, then the form quits.
+        If (m.Msg = WM_QUERYENDSESSION) Then
             PQuitter()
         End If
     End Sub

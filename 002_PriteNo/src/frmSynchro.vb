@@ -215,7 +215,7 @@ Partial Public Class frmSynchro
         oXmlDb.CloseWrite()
 
         For Each oRess In moDBRess.GetAllRess
-            If oRess.iStatus = 1 Then oRess.iStatus = 2
+            If oRess.iStatus = Ressource.cStatus.ciNew Then oRess.iStatus = Ressource.cStatus.ciPresent
         Next
 
         For i = 0 To listSites.Count - 1
@@ -256,7 +256,7 @@ Partial Public Class frmSynchro
             For Each oRess In moDBRess.GetAllRess
                 If oRess.isNotDeleted Then
                     oRess.PCheck()
-                    If oRess.dtDateXMLContent < oDateUpd And oRess.iStatus = 1 Then oRess.iStatus = 2
+                    If oRess.dtDateXMLContent < oDateUpd And oRess.iStatus = Ressource.cStatus.ciNew Then oRess.iStatus = Ressource.cStatus.ciPresent
                 End If
             Next
             ChangeStatus(moTrad.Trad("LIB_OK"))

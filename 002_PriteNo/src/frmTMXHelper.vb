@@ -41,7 +41,7 @@ Public Class frmTMXHelper
         Select Case (m.Msg)
             ' WM_QUERYENDSESSION arrives at logoff or shutdown and runs PQuitter after the base
             ' handler.
-            Case &H11 ' WM_QUERYENDSESSION
+            Case WM_QUERYENDSESSION
                 PQuitter()
         End Select
     End Sub
