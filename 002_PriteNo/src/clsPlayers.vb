@@ -93,7 +93,6 @@ Public Class clsPlayers
         Dim oWebReq As HttpWebRequest
         Dim oWebResponse As HttpWebResponse
         Dim sTmp As String
-        Dim oStream As Stream
 
         ' Choose is 1-based, so iEnv 0 to 3 selects items 1 to 4. For example, iEnv 2 with iStart
         ' 20 requests environment=Coast&start=20, and iEnv 0 sends an empty environment value.
@@ -266,8 +265,8 @@ Public Class clsPlayers
         Dim iCpt As Integer
 
         ' Construction du document Xml
-        oXmlRootElement = CType(oXmlDocument.CreateElement("rank"), XmlNode)
-        oXmlAttribute = CType(oXmlDocument.CreateAttribute("date"), XmlAttribute)
+        oXmlRootElement = oXmlDocument.CreateElement("rank")
+        oXmlAttribute = oXmlDocument.CreateAttribute("date")
         ' The saved date is today's date and not mdtDate. PLoadXML splits it on '-' into year,
         ' month and day, so the format must stay yyyy-MM-dd.
         oXmlAttribute.InnerText = System.DateTime.Now.ToString("yyyy-MM-dd")
@@ -277,11 +276,11 @@ Public Class clsPlayers
 
         ' Création des noeux joueurs
         For Each oPlayer In moName.Values
-            oXmlPlayer = CType(oXmlDocument.CreateElement("player"), XmlNode)
-            oXmlAttribute = CType(oXmlDocument.CreateAttribute("name"), XmlAttribute)
+            oXmlPlayer = oXmlDocument.CreateElement("player")
+            oXmlAttribute = oXmlDocument.CreateAttribute("name")
             oXmlAttribute.InnerText = oPlayer.sName
             oXmlPlayer.Attributes.SetNamedItem(oXmlAttribute)
-            oXmlAttribute = CType(oXmlDocument.CreateAttribute("country"), XmlAttribute)
+            oXmlAttribute = oXmlDocument.CreateAttribute("country")
             oXmlAttribute.InnerText = oPlayer.sCountry
             oXmlPlayer.Attributes.SetNamedItem(oXmlAttribute)
             oXmlRootElement.AppendChild(oXmlPlayer)
@@ -292,16 +291,16 @@ Public Class clsPlayers
                 ' Only environments with a positive rank are written, so a missing env element
                 ' means no rank.
                 If oPlayer(oEnvEnum) > 0 Then
-                    oXmlEnv = CType(oXmlDocument.CreateElement("env"), XmlNode)
-                    oXmlAttribute = CType(oXmlDocument.CreateAttribute("id"), XmlAttribute)
+                    oXmlEnv = oXmlDocument.CreateElement("env")
+                    oXmlAttribute = oXmlDocument.CreateAttribute("id")
                     oXmlAttribute.InnerText = CStr(iCpt)
                     oXmlEnv.Attributes.SetNamedItem(oXmlAttribute)
-                    oXmlAttribute = CType(oXmlDocument.CreateAttribute("rank"), XmlAttribute)
-                    oXmlAttribute.InnerText = CType(CType(oPlayer(oEnvEnum), Integer), String)
+                    oXmlAttribute = oXmlDocument.CreateAttribute("rank")
+                    oXmlAttribute.InnerText = CStr(oPlayer(oEnvEnum))
                     oXmlEnv.Attributes.SetNamedItem(oXmlAttribute)
 
                     '** Added Score 20070417
-                    oXmlAttribute = CType(oXmlDocument.CreateAttribute("score"), XmlAttribute)
+                    oXmlAttribute = oXmlDocument.CreateAttribute("score")
                     ' The score text uses the current culture, and PLoadXML reads it back the same
                     ' way. Both steps must run under the same decimal separator.
                     oXmlAttribute.InnerText = CType(CType(oPlayer.dScore(oEnvEnum), Single), String)

@@ -7,7 +7,6 @@ Public Class clsTMFilelist
 
     Public Function PAddFile(ByVal sFilePath As String) As clsTMFile
         Dim oNewFile As clsTMFile = New clsTMFile(sFilePath)
-        oNewFile = New clsTMFile(sFilePath)
         oNewFile.PFileAnalyse()
         _oListe.Add(oNewFile)
         Return oNewFile

@@ -288,7 +288,7 @@ Partial Public Class frmSynchro
             oOutFile = New IO.FileStream(sNewAppPath, IO.FileMode.Create)
             oReq = Net.HttpWebRequest.Create(sURL)
             oResp = oReq.GetResponse
-            oCurr = oReq.GetResponse.GetResponseStream
+            oCurr = oResp.GetResponseStream
             iTotalToLoad = oResp.ContentLength
             Do
                 iRead = oCurr.Read(arrBuffer, 0, 1000)
