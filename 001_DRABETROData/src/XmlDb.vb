@@ -94,37 +94,37 @@ Public Class XmlDb
         Return moXml.SelectNodes(msRoot & "/" & msElem)
     End Function
 
-    Public Function ReadOne(ByVal sXMLFile As String, ByVal iId As String) As XmlNode
+    Public Function ReadOne(ByVal sXMLFile As String, ByVal sId As String) As XmlNode
         If sXMLFile <> "" Then InitWrite(sXMLFile)
         ' Returns Nothing when no record has that id.
-        Return moXml.SelectSingleNode(msRoot & "/" & msElem & "[@id='" & iId & "']")
+        Return moXml.SelectSingleNode(msRoot & "/" & msElem & "[@id='" & sId & "']")
     End Function
 
-    Public Function ReadTextS(ByVal iId As String) As String
+    Public Function ReadTextS(ByVal sId As String) As String
         ' The S variants throw when the id or field is missing. ReadText catches this and returns
         ' a marker string instead.
-        Return moXml.SelectSingleNode(msRoot & "/" & msElem & "[@id='" & iId & "']").InnerText
+        Return moXml.SelectSingleNode(msRoot & "/" & msElem & "[@id='" & sId & "']").InnerText
     End Function
 
-    Public Function ReadTextS(ByVal iId As String, ByVal sField As String) As String
-        Return moXml.SelectSingleNode(msRoot & "/" & msElem & "[@id='" & iId & "']").SelectSingleNode(sField).InnerText
+    Public Function ReadTextS(ByVal sId As String, ByVal sField As String) As String
+        Return moXml.SelectSingleNode(msRoot & "/" & msElem & "[@id='" & sId & "']").SelectSingleNode(sField).InnerText
     End Function
 
-    Public Function ReadText(ByVal iId As String) As String
+    Public Function ReadText(ByVal sId As String) As String
         Try
-            Return ReadTextS(iId)
+            Return ReadTextS(sId)
         Catch ex As Exception
             ' The "?? id" marker lets a missing text show up in the interface instead of stopping
             ' it.
-            Return "?? " & iId
+            Return "?? " & sId
         End Try
     End Function
 
-    Public Function ReadText(ByVal iId As String, ByVal sField As String) As String
+    Public Function ReadText(ByVal sId As String, ByVal sField As String) As String
         Try
-            Return ReadTextS(iId, sField)
+            Return ReadTextS(sId, sField)
         Catch ex As Exception
-            Return "? " & iId & " - " & sField
+            Return "? " & sId & " - " & sField
         End Try
     End Function
 
@@ -164,10 +164,10 @@ Public Class XmlDb
         moUpdateNode = Nothing
     End Sub
 
-    Public Sub AddOne(ByVal iId As String)
+    Public Sub AddOne(ByVal sId As String)
         Dim oAttr As XmlAttribute
         oAttr = moXml.CreateAttribute("id")
-        oAttr.InnerText = iId
+        oAttr.InnerText = sId
         ' BuildNode must run first so moUpdateNode exists. SetNamedItem replaces any id the record
         ' already has.
         moUpdateNode.Attributes.SetNamedItem(oAttr)

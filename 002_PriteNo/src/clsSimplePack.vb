@@ -158,22 +158,22 @@ Public Class clsSimplePack
     ''' Here the log name is resolved under the LogPath parameter.
     ''' </summary>
     Public Sub PUninstall()
-        Dim oLeturn As StreamReader
+        Dim oRead As StreamReader
         Dim sLine As String
         Dim bFailed As Boolean = False
-        oLeturn = New StreamReader(Path.Combine(goPar.Param("LogPath"), msInstLog))
+        oRead = New StreamReader(Path.Combine(goPar.Param("LogPath"), msInstLog))
         ' After the last line, one more pass runs with Nothing. No delete error, including that
         ' pass, stops the rest; a file that is still there afterwards counts as a failure.
         Do
-            sLine = oLeturn.ReadLine
+            sLine = oRead.ReadLine
             Try
                 File.Delete(Ressource.RealPath(sLine))
             Catch ex As Exception
                 If sLine IsNot Nothing AndAlso File.Exists(Ressource.RealPath(sLine)) Then bFailed = True
             End Try
         Loop Until sLine Is Nothing
-        oLeturn.Close()
-        oLeturn = Nothing
+        oRead.Close()
+        oRead = Nothing
         ' The log is kept, so the pack stays installed and the caller reports the failure.
         If bFailed Then Throw New IOException(msInstLog)
 

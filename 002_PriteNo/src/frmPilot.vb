@@ -27,7 +27,7 @@ Public Class frmPilot
         End If
     End Sub
 
-    Private Sub frmExplorer_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmPilot_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             Trad()
             InitForm()
@@ -365,7 +365,7 @@ Public Class frmPilot
         End If
     End Sub
 
-    Private Sub PDblCkickListElem(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvwRess.DoubleClick
+    Private Sub PDblClickListElem(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvwRess.DoubleClick
         'On fait le boulot plus haut pour sélectionner la ressource
         If lvwRess.SelectedItems.Count > 0 Then
             ctrlDetailRess.cmdAction_Click(Nothing, Nothing)

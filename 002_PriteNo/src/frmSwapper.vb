@@ -52,7 +52,7 @@ Public Class frmSwapper
         chkBackup.Checked = (goPar.Param("SwapBackup") = "1")
     End Sub
 
-    Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClose.Click
+    Private Sub cmdClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClose.Click
         Me.Close()
     End Sub
     ''' <summary>

@@ -330,7 +330,7 @@ Partial Public Class frmSynchro
             Try
                 oRess = moDBRess.GetOneRess(oRessUpd.sID)
                 oRess.FMerge(oRessUpd)
-            Catch oExeption As Exception
+            Catch oException As Exception
                 moDBRess.AddRess(oRessUpd)
             End Try
         Next

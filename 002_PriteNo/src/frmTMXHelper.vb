@@ -65,11 +65,11 @@ Public Class frmTMXHelper
 
 #End Region
 
-    Private Sub e_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles MyBase.DragEnter
+    Private Sub frmTMXHelper_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles MyBase.DragEnter
         e.Effect = DragDropEffects.Copy
     End Sub
 
-    Private Sub e_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles MyBase.DragDrop
+    Private Sub frmTMXHelper_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles MyBase.DragDrop
         If e.Data.GetDataPresent(DataFormats.Text) Then
             Dim sData As String = CStr(e.Data.GetData(DataFormats.Text))
             Dim bValidTracks As Boolean = False

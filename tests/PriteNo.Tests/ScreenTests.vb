@@ -126,7 +126,7 @@ Public Class ScreenTests
 
     Private Sub PDrop(ByVal oFrm As frmTMXHelper, ByVal sLink As String)
         Dim oArgs As New DragEventArgs(New DataObject(DataFormats.Text, sLink), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)
-        GetType(frmTMXHelper).GetMethod("e_DragDrop", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(oFrm, New Object() {oFrm, oArgs})
+        GetType(frmTMXHelper).GetMethod("frmTMXHelper_DragDrop", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(oFrm, New Object() {oFrm, oArgs})
     End Sub
 
     <Fact>
