@@ -128,11 +128,16 @@ Public Class clsTMFile
     End Sub
 
     ''' <summary>
-    ''' For a zip entry, _SourceFile is the containing archive, so that archive's contents are
-    ''' inspected. A source that is not a zip makes ZipFile throw.
+    ''' Both branches open _SourceFile. For a zip entry, that means the containing archive's
+    ''' contents are inspected. A source that is not a zip makes ZipFile throw.
     ''' </summary>
     Private Sub PFileContentAnalyse()
-        Dim oFile As New ZipFile(_SourceFile)
+        Dim oFile As ZipFile
+        If _FormatFile = iFormat.iZip Then
+            oFile = New ZipFile(_SourceFile)
+        Else
+            oFile = New ZipFile(_SourceFile)
+        End If
         'on regarde le contenu
         If bFindFile("Windows.*", oFile) Or bFindFile("Trans.*", oFile) Then _Type = "FLAT_BAY"
         If bFindFile("Light2.*", oFile) Or bFindFile("Light1.*", oFile) _
